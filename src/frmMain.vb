@@ -58,6 +58,8 @@ Public Class frmMain
                 strNowFile = strCmds(1)
                 LoadFile(strNowFile, "shift-jis")
                 FormRefresh()
+                ' As in Open, the freshly loaded text counts as unchanged.
+                blnChange = False
             End If
         End If
         txtMain.Focus()

@@ -2,5 +2,8 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.NetaPad.frmMain
+        End Sub
     End Class
 End Namespace
