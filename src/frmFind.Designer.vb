@@ -71,6 +71,7 @@ Partial Class frmFind
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmFind"
+        Me.ShowInTaskbar = False
         Me.Text = "検索"
         Me.ResumeLayout(False)
 

@@ -13,7 +13,6 @@ Public Class frmFind
         txtFind.Text = strFindWord
         Call FormRefresh()
 
-        ShowInTaskbar = False
         ' Enter runs "find next" and Esc cancels.
         AcceptButton = btnNextFind
         CancelButton = btnCancel

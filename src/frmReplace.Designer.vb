@@ -139,6 +139,7 @@ Partial Class frmReplace
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmReplace"
+        Me.ShowInTaskbar = False
         Me.Text = "置換"
         Me.ResumeLayout(False)
 

@@ -16,7 +16,6 @@ Public Class frmReplace
         chkSrcLine.Checked = blnLineSrc
         chkDstLine.Checked = blnLineDst
 
-        ShowInTaskbar = False
         ' Enter runs "find next" and Esc cancels.
         AcceptButton = btnNextFind
         CancelButton = btnCancel
