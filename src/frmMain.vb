@@ -662,8 +662,8 @@ Public Class frmMain
         Dim dc As Integer '改行の位置
         Dim s As String
         s = txtMain.Text
-        s = s.Replace(vbCrLf, vbLf)
-        s = s.Replace(vbCr, vbLf)
+        ' A lone CR becomes LF; CRLF keeps both characters, so indexes here match SelectionStart.
+        s = System.Text.RegularExpressions.Regex.Replace(s, "\r(?!\n)", vbLf)
 
         Dim text_pos As Integer
 
@@ -692,8 +692,8 @@ Public Class frmMain
         Dim dc As Integer '改行の位置
         Dim s As String
         s = txtMain.Text
-        s = s.Replace(vbCrLf, vbLf)
-        s = s.Replace(vbCr, vbLf)
+        ' A lone CR becomes LF; CRLF keeps both characters, so indexes here match SelectionStart.
+        s = System.Text.RegularExpressions.Regex.Replace(s, "\r(?!\n)", vbLf)
 
         Dim jumpRow As Integer = 1
         scrollpos = 0

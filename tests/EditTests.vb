@@ -65,4 +65,154 @@ Public Class EditTests
         Assert.Equal("abc", Txt(f).Text)
         Assert.Equal("abc", Clipboard.GetText())
     End Sub
+
+    <Fact>
+    Public Sub FindSelectsEachHitThenOffersTheTop()
+        Dim f = NewMain()
+        Type(f, "apple one" & vbCrLf & "banana apple")
+        Txt(f).Select(0, 0)
+        Click(f, "mnuFind")
+        Dim d = Owned(Of frmFind)(f)
+        Dim btn As Button = Member(d, "btnNextFind")
+        Assert.False(btn.Enabled)
+        Member(d, "txtFind").Text = "apple"
+        btn.PerformClick()
+        Assert.Equal(0, Txt(f).SelectionStart)
+        btn.PerformClick()
+        Assert.Equal(Txt(f).Text.LastIndexOf("apple"), Txt(f).SelectionStart)
+        Answer(Press("OK"), Press("Yes"))
+        btn.PerformClick()
+        Assert.Equal({"検索|下方向に ""apple"" は見つかりませんでした", "検索|先頭から再検索を行いますか？"}, Boxes)
+        Assert.Equal(0, Txt(f).SelectionStart)
+        d.Close()
+        Click(f, "mnuNext")
+        Assert.Equal("apple", Txt(f).SelectedText)
+        Assert.Equal(Txt(f).Text.LastIndexOf("apple"), Txt(f).SelectionStart)
+        Assert.Equal(2, Boxes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub FindNextWithoutWordOpensDialog()
+        Dim f = NewMain()
+        Type(f, "text")
+        Click(f, "mnuNext")
+        Dim d = Owned(Of frmFind)(f)
+        Assert.Equal("", Member(d, "txtFind").Text)
+        Answer(Press("OK"), Press("No"))
+        Member(d, "txtFind").Text = "zzz"
+        Member(d, "btnNextFind").PerformClick()
+        Assert.Equal("zzz", GetVar("strFindWord"))
+        Assert.Equal(2, Boxes.Count)
+        Assert.Equal("text", Txt(f).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceAllAndValuesKeptBetweenOpenings()
+        Dim f = NewMain()
+        Type(f, "apple pie, apple tart")
+        Click(f, "mnuReplace")
+        Dim d = Owned(Of frmReplace)(f)
+        Member(d, "txtBefore").Text = "apple"
+        Member(d, "txtAfter").Text = "pear"
+        Member(d, "btnReplaceAll").PerformClick()
+        Assert.Equal("pear pie, pear tart", Txt(f).Text)
+        Member(d, "btnCancel").PerformClick()
+        Click(f, "mnuReplace")
+        d = Owned(Of frmReplace)(f)
+        Assert.Equal("apple", Member(d, "txtBefore").Text)
+        Assert.Equal("pear", Member(d, "txtAfter").Text)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceFindsFirstThenReplacesAndMovesOn()
+        Dim f = NewMain()
+        Type(f, "a-b-c")
+        Txt(f).Select(0, 0)
+        Click(f, "mnuReplace")
+        Dim d = Owned(Of frmReplace)(f)
+        Member(d, "txtBefore").Text = "-"
+        Member(d, "txtAfter").Text = "+"
+        Dim replaceNext As Button = Member(d, "btnReplace")
+        replaceNext.PerformClick()
+        Assert.Equal("a-b-c", Txt(f).Text)
+        Assert.Equal(1, Txt(f).SelectionStart)
+        replaceNext.PerformClick()
+        Assert.Equal("a+b-c", Txt(f).Text)
+        Assert.Equal(3, Txt(f).SelectionStart)
+        Member(d, "txtBefore").Text = ""
+        Assert.False(replaceNext.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceLineBreakModes()
+        Dim f = NewMain()
+        Type(f, "a,b")
+        Click(f, "mnuReplace")
+        Dim d = Owned(Of frmReplace)(f)
+        Member(d, "txtBefore").Text = ","
+        Member(d, "chkDstLine").Checked = True
+        Assert.False(Member(d, "txtAfter").Enabled)
+        Member(d, "btnReplaceAll").PerformClick()
+        Assert.Equal("a" & vbCrLf & "b", Txt(f).Text)
+        Member(d, "chkDstLine").Checked = False
+        Member(d, "txtAfter").Text = "|"
+        Member(d, "chkSrcLine").Checked = True
+        Assert.False(Member(d, "txtBefore").Enabled)
+        Member(d, "btnReplaceAll").PerformClick()
+        Assert.Equal("a|" & vbLf & "b", Txt(f).Text)
+        Member(d, "btnCancel").PerformClick()
+        Assert.True(GetVar("blnLineSrc"))
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFileOpens()
+        Dim f = NewMain()
+        Dim name = Path.Combine(Dir, "drop.txt")
+        File.WriteAllText(name, "落とした", Sjis)
+        Dim files As New DragEventArgs(New DataObject(DataFormats.FileDrop, {name}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        CallHidden(Txt(f), "OnDragEnter", files)
+        Assert.Equal(DragDropEffects.Copy, files.Effect)
+        CallHidden(Txt(f), "OnDragDrop", files)
+        Assert.Equal("落とした", Txt(f).Text)
+        Assert.Equal("drop.txt - ネタエディタ", f.Text)
+        Assert.False(GetVar("blnChange"))
+        Dim text As New DragEventArgs(New DataObject(DataFormats.Text, "x"), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)
+        CallHidden(Txt(f), "OnDragEnter", text)
+        Assert.Equal(DragDropEffects.None, text.Effect)
+    End Sub
+
+    <Fact>
+    Public Sub BackgroundFollowsAndWidthStaysAtLeast310()
+        Dim f = NewMain()
+        f.Location = New Drawing.Point(40, 30)
+        f.Size = New Drawing.Size(400, 300)
+        Application.DoEvents()
+        Assert.Equal(f.Bounds, f.fBack.Bounds)
+        Assert.Equal(392, Txt(f).Width)
+        Assert.Equal(254, Txt(f).Height)
+        f.Width = 200
+        Application.DoEvents()
+        Assert.Equal(310, f.Width)
+        Assert.Equal(310, f.fBack.Width)
+        Assert.Equal(302, Txt(f).Width)
+    End Sub
+
+    <Fact>
+    Public Sub CaretRowColumnAndJumpToLine()
+        Dim f = NewMain()
+        Txt(f).Text = "ab" & vbCrLf & "cd" & vbCrLf & "ef"
+        Dim row, col As Integer
+        For Each c In {New With {.At = 0, .Row = 1, .Col = 1}, New With {.At = 6, .Row = 2, .Col = 3}, New With {.At = 9, .Row = 3, .Col = 2}}
+            Txt(f).Select(c.At, 0)
+            f.NowPos(row, col)
+            Assert.Equal({c.Row, c.Col}, {row, col})
+        Next
+        f.JumpToLine(3)
+        Txt(f).SelectionLength = 2
+        Assert.Equal("ef", Txt(f).SelectedText)
+        f.JumpToLine(9)
+        Assert.Equal(8, Txt(f).SelectionStart)
+        f.JumpToLine(0)
+        Assert.Equal(0, Txt(f).SelectionStart)
+    End Sub
 End Class
