@@ -23,6 +23,8 @@ Public Class frmMain
 #Region "Designerで使用"
 #Region "ファイル"
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when ShowInTaskbar recreates the window; like Windows, this runs once.
+        RemoveHandler MyBase.Load, AddressOf frmMain_Load
         'まず、あらかじめフォントを作成 
         Dim fy As New Font("ＭＳ ゴシック", 9)
         'でコントロールに設定 

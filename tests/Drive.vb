@@ -81,11 +81,20 @@ Module Drive
         Answers.Clear()
         Boxes.Clear()
         Answer()
+        HideEarlierWindows()
         Dim f As New frmMain()
         f.Show()
         Application.DoEvents()
         Return f
     End Function
+
+    ''' <summary>Hides the windows of earlier tests, so that only this test's are on the screen.</summary>
+    Sub HideEarlierWindows()
+        For Each earlier In Application.OpenForms.Cast(Of Form)().ToList()
+            earlier.Hide()
+        Next
+        Application.DoEvents()
+    End Sub
 
     ''' <summary>Answers the next modal windows, one action each, in the order they open.</summary>
     Sub Answer(ParamArray actions() As Action(Of Form))
@@ -141,6 +150,7 @@ Module Drive
     ''' </summary>
     Function Start(ini As String, ParamArray args() As String) As Process
         If Started IsNot Nothing AndAlso Not Started.HasExited Then Started.Kill()
+        HideEarlierWindows()
         File.Delete("NetaPad.ini")
         If ini IsNot Nothing Then File.WriteAllText("NetaPad.ini", ini)
         Dim psi As New ProcessStartInfo("mono", """NetaPad.exe"" " & String.Join(" ", args)) With {.UseShellExecute = False}
@@ -169,9 +179,9 @@ Module Drive
         Return ""
     End Function
 
-    ''' <summary>Focuses the window and presses the keys, as xdotool's key command names them.</summary>
+    ''' <summary>Clicks into the window near its left edge and presses the keys, as xdotool names them.</summary>
     Sub Keys(window As String, keyNames As String)
-        Xdo("windowfocus " & window)
+        Xdo("mousemove --window " & window & " 5 60 click 1")
         Threading.Thread.Sleep(300)
         For Each k In keyNames.Split(" "c)
             Xdo("key " & k)

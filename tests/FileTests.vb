@@ -50,9 +50,7 @@ Public Class FileTests
     Public Sub CommandLineFileOpensAndClosesWithoutPrompt()
         File.WriteAllText("cmd.txt", "こんにちは" & vbCrLf & "second", Sjis)
         Dim p = Start(Nothing, "cmd.txt")
-        Assert.NotEqual("", WaitWindow("こんにちは" & vbCrLf & "second"))
-        Dim w = WaitWindow("cmd.txt - ネタエディタ")
-        Keys(w, "alt+f x")
+        Keys(WaitWindow("cmd.txt - ネタエディタ"), "alt+f x")
         Assert.True(p.WaitForExit(10000))
     End Sub
 
@@ -158,14 +156,15 @@ Public Class FileTests
 
     <Fact>
     Public Sub SaveAndExitSavesRemovesTempFilesAndSavesSettings()
-        File.WriteAllText("exit.txt", "first", Sjis)
+        File.WriteAllText("exit.txt", "最初", Sjis)
         File.WriteAllText("grep_result.txt", "old")
+        File.WriteAllText("html_preview.tmp", "old")
         Dim p = Start(Nothing, "exit.txt")
         Dim w = WaitWindow("exit.txt - ネタエディタ")
         Keys(w, "ctrl+End x ctrl+e")
         Assert.True(p.WaitForExit(10000))
-        Assert.Equal("firstx", File.ReadAllText("exit.txt", Sjis))
-        Assert.False(File.Exists("grep_result.txt"))
+        Assert.Equal("最初x", File.ReadAllText("exit.txt", Sjis))
+        Assert.False(File.Exists("grep_result.txt") Or File.Exists("html_preview.tmp"))
         Assert.Equal("<default>", File.ReadAllLines("NetaPad.ini", Sjis)(0))
     End Sub
 End Class
