@@ -486,6 +486,11 @@ Public Class frmMain
             ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         '印刷するテキストが1ページに収まりきれない時、複数ページに渡る
         Dim x, y As Integer
+        ' Mono draws on a printer page in points (1/72 inch) but gives MarginBounds in 1/100 inch,
+        ' so each page is scaled to fit it; the preview draws in 1/100 inch already.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, PrintDocument).PrintController.IsPreview Then
+            e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        End If
         ' This counter is only for the page header; it is reset when the last page is done.
         printPageCount += 1
         x = e.MarginBounds.Left - 40
