@@ -2,7 +2,8 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Text
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+' One thread runs every test, so that the windows of all tests share one message loop.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True, MaxParallelThreads:=1)>
 
 ''' <summary>
 ''' Drives the program as a user does: frmMain shown as My.MyApplication shows it, menu items
@@ -179,8 +180,9 @@ Module Drive
         Return ""
     End Function
 
-    ''' <summary>Clicks into the window near its left edge and presses the keys, as xdotool names them.</summary>
+    ''' <summary>Raises the window, clicks into it near its left edge and presses the keys, as xdotool names them.</summary>
     Sub Keys(window As String, keyNames As String)
+        Xdo("windowraise " & window)
         Xdo("mousemove --window " & window & " 5 60 click 1")
         Threading.Thread.Sleep(300)
         For Each k In keyNames.Split(" "c)
