@@ -143,21 +143,18 @@ Module Drive
 
     ' ---- The program as its own process, for what ends the process (End) ----
 
-    Private Started As Process
-
     ''' <summary>
     ''' Starts the program with this NetaPad.ini (none if Nothing) and these arguments, after ending
-    ''' one that a failed test left open.
+    ''' every copy that an earlier test left open.
     ''' </summary>
     Function Start(ini As String, ParamArray args() As String) As Process
-        If Started IsNot Nothing AndAlso Not Started.HasExited Then Started.Kill()
+        Process.Start("pkill", "-f NetaPad\.exe").WaitForExit()
         HideEarlierWindows()
         File.Delete("NetaPad.ini")
         If ini IsNot Nothing Then File.WriteAllText("NetaPad.ini", ini)
         Dim psi As New ProcessStartInfo("mono", """NetaPad.exe"" " & String.Join(" ", args)) With {.UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        Started = Process.Start(psi)
-        Return Started
+        Return Process.Start(psi)
     End Function
 
     Function Xdo(args As String) As String
@@ -169,12 +166,18 @@ Module Drive
         End Using
     End Function
 
-    ''' <summary>Waits for a shown window with this exact title and returns its id ("" if none).</summary>
+    ''' <summary>
+    ''' Waits for a shown window with this exact title and returns its id ("" if none). Of several, the
+    ''' newest (highest id) is taken: Mono leaves the window it had before a handle was recreated,
+    ''' and a second look a moment later lets it finish that.
+    ''' </summary>
     Function WaitWindow(title As String) As String
+        Dim find = Function() Xdo("search --onlyvisible --name .").Split(ControlChars.Lf).Where(Function(id) id <> "" AndAlso Xdo("getwindowname " & id) = title).ToList()
         For i = 1 To 60
-            For Each id In Xdo("search --onlyvisible --name .").Split(ControlChars.Lf).Reverse()
-                If id <> "" AndAlso Xdo("getwindowname " & id) = title Then Return id
-            Next
+            If find().Any() Then
+                Threading.Thread.Sleep(1000)
+                Return find().OrderBy(Function(id) CLng(id)).Last()
+            End If
             Threading.Thread.Sleep(300)
         Next
         Return ""
