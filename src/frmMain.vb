@@ -230,8 +230,8 @@ Public Class frmMain
         ' Paste runs only when the clipboard holds text.
         Dim tx As IDataObject = Clipboard.GetDataObject()
 
-        ' ClipboardオブジェクトのデータがText型か調べる 
-        If tx.GetDataPresent(DataFormats.Text) Then
+        ' ClipboardオブジェクトのデータがText型か調べる (Mono gives Nothing for an empty clipboard)
+        If tx IsNot Nothing AndAlso tx.GetDataPresent(DataFormats.Text) Then
             txtMain.Paste() 'クリップボードのデータを貼り付け 
         End If
     End Sub
@@ -262,7 +262,7 @@ Public Class frmMain
         ' The clipboard can change outside the program, so Paste is re-enabled or disabled each
         ' time the menu opens.
         Dim tx As IDataObject = Clipboard.GetDataObject()
-        If tx.GetDataPresent(DataFormats.Text) Then
+        If tx IsNot Nothing AndAlso tx.GetDataPresent(DataFormats.Text) Then
             mnuPaste.Enabled = True
         Else
             mnuPaste.Enabled = False
@@ -575,7 +575,7 @@ Public Class frmMain
     End Sub
     Private Sub cmnPaste_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnPaste.Click
         Dim tx As IDataObject = Clipboard.GetDataObject()
-        If tx.GetDataPresent(DataFormats.Text) Then txtMain.Paste()
+        If tx IsNot Nothing AndAlso tx.GetDataPresent(DataFormats.Text) Then txtMain.Paste()
     End Sub
     Private Sub cmnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnDelete.Click
         txtMain.SelectedText = ""

@@ -10,8 +10,10 @@ Public Class EditTests
     <Fact>
     Public Sub EditMenuFollowsStateAndEdits()
         Dim f = NewMain()
+        Clipboard.Clear()
         Popup(f, "mnuEdit")
-        Assert.False(Menu(f, "mnuFind").Enabled Or Menu(f, "mnuCut").Enabled Or Menu(f, "mnuCopy").Enabled Or Menu(f, "mnuDelete").Enabled)
+        Assert.False(Menu(f, "mnuFind").Enabled Or Menu(f, "mnuCut").Enabled Or Menu(f, "mnuCopy").Enabled Or Menu(f, "mnuDelete").Enabled Or Menu(f, "mnuPaste").Enabled)
+        Click(f, "mnuPaste")
         Type(f, "abc def")
         Txt(f).Select(0, 3)
         Popup(f, "mnuEdit")
@@ -41,6 +43,8 @@ Public Class EditTests
     <Fact>
     Public Sub ContextMenuUndoIsOneShot()
         Dim f = NewMain()
+        Clipboard.Clear()
+        Click(f, "cmnPaste")
         Type(f, "one")
         Type(f, " two")
         Dim popup = Sub() CallHidden(f.Controls(0).ContextMenu, "OnPopup", EventArgs.Empty)
