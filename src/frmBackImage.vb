@@ -41,7 +41,6 @@ Public Class frmBackImage
         ' CheckFileExists means an OK result always names an existing file.
         If ofd.ShowDialog = DialogResult.OK Then
             txtBackImageFile.Text = ofd.FileName
-            strBackImageFile = ofd.FileName
         End If
 
         ofd.Dispose()

@@ -157,6 +157,8 @@ Public Class frmMain
 
     '背景画像アップデート
     Private Sub BackImageRefresh()
+        ' The picture shown so far is released once replaced, unless it is the built-in one.
+        Dim imOld As Image = fBack.picBackImage.Image
         '反映
         If strBackImageFile = "<default>" Then
             fBack.picBackImage.Image = bmpDefaultImage
@@ -173,6 +175,7 @@ Public Class frmMain
                 fBack.picBackImage.Image = bmpDefaultImage
             End If
         End If
+        If imOld IsNot Nothing AndAlso imOld IsNot bmpDefaultImage Then imOld.Dispose()
     End Sub
 
 #End Region
@@ -195,7 +198,8 @@ Public Class frmMain
             "変更を保存しますか？", strSoftName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
             Select Case ansDialog
                 Case DialogResult.Yes
-                    Save()
+                    ' A cancelled Save As keeps the text.
+                    If Not Save() Then Exit Sub
                     txtMain.Text = ""
                     blnChange = False
                 Case DialogResult.No
@@ -209,6 +213,9 @@ Public Class frmMain
         Else
             txtMain.Text = ""
         End If
+        ' The new text is untitled, so Save asks for a name instead of overwriting the last file.
+        strNowFile = "無題"
+        FormRefresh()
     End Sub
 #Region "編集"
     'コピー
@@ -370,11 +377,11 @@ Public Class frmMain
             strNowFile = opendlg.FileName
             LoadFile(strNowFile, "shift-jis")
             FormRefresh()
+            ' LoadFile sets txtMain.Text, which fires TextChanged and sets blnChange. Clearing the
+            ' flag afterwards marks the freshly opened text as unchanged.
+            blnChange = False
         End If
         opendlg.Dispose()
-        ' LoadFile sets txtMain.Text, which fires TextChanged and sets blnChange. Clearing the
-        ' flag afterwards marks the freshly opened text as unchanged.
-        blnChange = False
     End Sub
     ''' <summary>
     ''' The title shows only the file name. fHTML is touched only while the preview is on, because
@@ -401,7 +408,7 @@ Public Class frmMain
                "変更を保存しますか？", strSoftName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
             Select Case ansDialog
                 Case DialogResult.Yes
-                    Save()
+                    If Not Save() Then Exit Sub
                     Open()
                 Case DialogResult.No
                     Open()
@@ -453,6 +460,9 @@ Public Class frmMain
         ppd.SetBounds(0, 0, 600, 600)
         ppd.Document = pd
         ppd.ShowDialog()
+        ppd.Dispose()
+        icLists.Dispose()
+        pd.Dispose()
     End Sub
 
     '印刷
@@ -913,6 +923,16 @@ Public Class frmMain
     Private Sub txtMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtMain.DragDrop
         Dim fileNames() As String
         fileNames = e.Data.GetData(DataFormats.FileDrop, False)
+        If blnChange And txtMain.Text <> "" Then '保存を求める
+            Select Case MessageBox.Show("ファイル """ & strNowFile & """ の内容は変更されています。" & vbCrLf & _
+               "変更を保存しますか？", strSoftName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
+                Case DialogResult.Yes
+                    If Not Save() Then Exit Sub
+                Case DialogResult.No
+                Case Else
+                    Exit Sub
+            End Select
+        End If
         ' Only the first dropped file is opened.
         strNowFile = fileNames(0)
         LoadFile(strNowFile, "shift-jis")

@@ -42,7 +42,7 @@ Public Class frmReplace
         Dim r, r2 As Integer
 
         Do While 1
-            If strWord = vbCr Then
+            If strWord = vbCrLf Then
                 str2 = "改行"
             Else
                 str2 = strWord
@@ -94,8 +94,8 @@ FIN:
 
     Private Sub btnNextFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNextFind.Click
         If blnLineSrc Then
-            ' Line-break mode searches for the carriage return alone.
-            strFindWord = vbCr
+            ' Line-break mode searches for the whole line break, CR and LF.
+            strFindWord = vbCrLf
         Else
             strFindWord = txtBefore.Text.ToString
         End If
@@ -111,7 +111,7 @@ FIN:
         Dim strFindWord, strAfter, strTemp As String
 
         If blnLineSrc Then
-            strFindWord = vbCr
+            strFindWord = vbCrLf
         Else
             strFindWord = txtBefore.Text.ToString
         End If
@@ -184,7 +184,7 @@ FIN:
         Dim strFindWord, strAfter As String
 
         If blnLineSrc Then
-            strFindWord = vbCr
+            strFindWord = vbCrLf
         Else
             strFindWord = txtBefore.Text.ToString
         End If
@@ -195,10 +195,10 @@ FIN:
             strAfter = txtAfter.Text.ToString
         End If
 
-        If strFindWord = vbCr Then
+        If strFindWord = vbCrLf Then
             ' Replace only when the selection is exactly the search word. Otherwise this click
             ' just finds, so the first click selects and the second replaces.
-            If fMain.txtMain.SelectedText = vbCr Then
+            If fMain.txtMain.SelectedText = vbCrLf Then
                 ' Setting SelectedText replaces the selection, and the search then continues after
                 ' the inserted text.
                 fMain.txtMain.SelectedText = strAfter

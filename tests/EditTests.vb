@@ -150,20 +150,24 @@ Public Class EditTests
     <Fact>
     Public Sub ReplaceLineBreakModes()
         Dim f = NewMain()
-        Type(f, "a,b")
+        Type(f, "a,b,c")
         Click(f, "mnuReplace")
         Dim d = Owned(Of frmReplace)(f)
         Member(d, "txtBefore").Text = ","
         Member(d, "chkDstLine").Checked = True
         Assert.False(Member(d, "txtAfter").Enabled)
         Member(d, "btnReplaceAll").PerformClick()
-        Assert.Equal("a" & vbCrLf & "b", Txt(f).Text)
+        Assert.Equal("a" & vbCrLf & "b" & vbCrLf & "c", Txt(f).Text)
         Member(d, "chkDstLine").Checked = False
         Member(d, "txtAfter").Text = "|"
         Member(d, "chkSrcLine").Checked = True
         Assert.False(Member(d, "txtBefore").Enabled)
+        Txt(f).Select(0, 0)
+        Member(d, "btnReplace").PerformClick()
+        Member(d, "btnReplace").PerformClick()
+        Assert.Equal("a|b" & vbCrLf & "c", Txt(f).Text)
         Member(d, "btnReplaceAll").PerformClick()
-        Assert.Equal("a|" & vbLf & "b", Txt(f).Text)
+        Assert.Equal("a|b|c", Txt(f).Text)
         Member(d, "btnCancel").PerformClick()
         Assert.True(GetVar("blnLineSrc"))
     End Sub
@@ -171,13 +175,19 @@ Public Class EditTests
     <Fact>
     Public Sub DroppedFileOpens()
         Dim f = NewMain()
+        Type(f, "edit")
         Dim name = Path.Combine(Dir, "drop.txt")
         File.WriteAllText(name, "落とした", Sjis)
         Dim files As New DragEventArgs(New DataObject(DataFormats.FileDrop, {name}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
         CallHidden(Txt(f), "OnDragEnter", files)
         Assert.Equal(DragDropEffects.Copy, files.Effect)
+        Answer(Press("Cancel"))
+        CallHidden(Txt(f), "OnDragDrop", files)
+        Assert.Equal("edit", Txt(f).Text)
+        Answer(Press("No"))
         CallHidden(Txt(f), "OnDragDrop", files)
         Assert.Equal("落とした", Txt(f).Text)
+        Assert.Equal(2, Boxes.Count)
         Assert.Equal("drop.txt - ネタエディタ", f.Text)
         Assert.False(GetVar("blnChange"))
         Dim text As New DragEventArgs(New DataObject(DataFormats.Text, "x"), 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)
