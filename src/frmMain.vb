@@ -877,13 +877,13 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadFile(ByVal strFileName As String, ByVal strEncoding As String)
-        ' Only these names and "UTP-8" are accepted. Any other name shows an error and ends the
+        ' Only these names and "UTF-8" are accepted. Any other name shows an error and ends the
         ' program. Every call here passes "shift-jis".
         If strEncoding = "shift-jis" Or strEncoding = "iso-2022-jp" Or strEncoding = "euc-jp" Then
             Dim sr As New StreamReader(strFileName, System.Text.Encoding.GetEncoding(strEncoding))
             txtMain.Text = sr.ReadToEnd()
             sr.Close()
-        ElseIf strEncoding = "UTP-8" Then
+        ElseIf strEncoding = "UTF-8" Then
             ' A StreamReader without an encoding reads UTF-8 and detects a byte-order mark.
             Dim sr As New StreamReader(strFileName)
             txtMain.Text = sr.ReadToEnd()
@@ -899,7 +899,7 @@ Public Class frmMain
             Dim sw As New StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding(strEncoding))
             sw.Write(txtMain.Text)
             sw.Close()
-        ElseIf strEncoding = "UTP-8" Then
+        ElseIf strEncoding = "UTF-8" Then
             ' A StreamWriter without an encoding writes UTF-8 without a byte-order mark.
             Dim sw As New StreamWriter(strFileName, False)
             sw.Write(txtMain.Text)
