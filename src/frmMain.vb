@@ -149,7 +149,7 @@ Public Class frmMain
     '背景の変更
     Private Sub mnuBackImageChange_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuBackImageChange.Click
         Dim fImageDialog As New frmBackImage()
-        fImageDialog.ShowDialog((Me)) '画面に表示
+        fImageDialog.ShowDialog(Me) '画面に表示
         fImageDialog.Dispose() '終了
         'アップデート
         BackImageRefresh()
@@ -685,7 +685,7 @@ Public Class frmMain
         Dim text_pos As Integer
 
         '現在のカーソルの位置
-        text_pos = txtMain.SelectionStart()
+        text_pos = txtMain.SelectionStart
 
         ' row and col are both 1-based.
         row = 1
@@ -726,7 +726,7 @@ Public Class frmMain
             jumpRow += 1
         Loop
 
-        txtMain.SelectionStart() = scrollpos
+        txtMain.SelectionStart = scrollpos
 
     End Sub
 
@@ -850,7 +850,7 @@ Public Class frmMain
     Private Sub HTMLPreviewReLoad()
         'HTMLの再生
         Dim fi As New StreamWriter(Application.StartupPath & "\html_preview.tmp", False, System.Text.Encoding.GetEncoding(932))
-        fi.WriteLine(txtMain.Text.ToString)
+        fi.WriteLine(txtMain.Text)
         fi.Close()
         fHTML.wbMain.Navigate(Application.StartupPath & "\html_preview.tmp")  'フォーム表示
     End Sub

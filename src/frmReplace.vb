@@ -97,7 +97,7 @@ FIN:
             ' Line-break mode searches for the whole line break, CR and LF.
             strFindWord = vbCrLf
         Else
-            strFindWord = txtBefore.Text.ToString
+            strFindWord = txtBefore.Text
         End If
 
         FindWord(strFindWord)
@@ -113,17 +113,17 @@ FIN:
         If blnLineSrc Then
             strFindWord = vbCrLf
         Else
-            strFindWord = txtBefore.Text.ToString
+            strFindWord = txtBefore.Text
         End If
 
         If blnLineDst Then
             '改行を置き換える
             strAfter = vbCrLf
         Else
-            strAfter = txtAfter.Text.ToString
+            strAfter = txtAfter.Text
         End If
 
-        strTemp = fMain.txtMain.Text.ToString
+        strTemp = fMain.txtMain.Text
         fMain.txtMain.Text = Replace(strTemp, strFindWord, strAfter)
     End Sub
 
@@ -186,13 +186,13 @@ FIN:
         If blnLineSrc Then
             strFindWord = vbCrLf
         Else
-            strFindWord = txtBefore.Text.ToString
+            strFindWord = txtBefore.Text
         End If
 
         If blnLineDst Then
             strAfter = vbCrLf
         Else
-            strAfter = txtAfter.Text.ToString
+            strAfter = txtAfter.Text
         End If
 
         If strFindWord = vbCrLf Then
