@@ -127,8 +127,7 @@ Public Class frmMain
             "変更を保存しますか？", strSoftName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
             Select Case ansDialog
                 Case DialogResult.Yes
-                    Dim blnRet As Boolean = Save()
-                    If blnRet = True Then
+                    If Save() Then
                         'そのままリターン 終了
                     Else
                         ' Save returns False when Save As was cancelled, so the window stays open.
@@ -164,10 +163,8 @@ Public Class frmMain
             fBack.picBackImage.Image = bmpDefaultImage
         Else
             If File.Exists(strBackImageFile) Then
-                Dim imFile As Image
                 ' Image.FromFile keeps the file open while the image is in use.
-                imFile = Image.FromFile(strBackImageFile)
-                fBack.picBackImage.Image = imFile
+                fBack.picBackImage.Image = Image.FromFile(strBackImageFile)
             Else
                 MsgBox("背景画像に指定されたファイルが見つかりません。" + vbCrLf + "背景画像は、初期設定に戻ります。", MsgBoxStyle.Critical, "エラー")
                 ' The setting itself is reset, so "<default>" is what SaveConfig writes on exit.
@@ -354,8 +351,7 @@ Public Class frmMain
     Private Function Save() As Boolean
         ' An unsaved document is recognised by strNowFile being exactly "無題".
         If strNowFile = "無題" Then 'まだ保存されていない
-            Dim ret As Boolean = SaveAs()
-            Save = ret
+            Save = SaveAs()
         Else '既存のファイル
             SaveFile(strNowFile, "shift-jis")
             blnChange = False
@@ -768,9 +764,7 @@ Public Class frmMain
     'Grep
     Private Sub mnuGrep_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrep.Click
         Dim fGrep As New frmGrep()
-        Dim DialogResult As System.Windows.Forms.DialogResult
-        DialogResult = fGrep.ShowDialog()
-        If DialogResult = System.Windows.Forms.DialogResult.OK Then
+        If fGrep.ShowDialog() = DialogResult.OK Then
             ' grep reads the current text from a temp file, not from txtMain. The temp file is
             ' deleted once the result is written.
             SaveFile(Application.StartupPath & "\grep.tmp", "shift-jis")
@@ -870,8 +864,7 @@ Public Class frmMain
     '保存終了
     Private Sub mnuSaveEnd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveEnd.Click
         ' The window closes only if the save succeeded; cancelling Save As keeps it open.
-        Dim ans As Boolean = Save()
-        If ans = True Then
+        If Save() Then
             Me.Close()
         End If
     End Sub

@@ -108,7 +108,7 @@ FIN:
     Private Sub btnReplaceAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReplaceAll.Click
         ' These locals hide the module variables, so replacing all leaves the saved search word
         ' unchanged.
-        Dim strFindWord, strAfter, strTemp As String
+        Dim strFindWord, strAfter As String
 
         If blnLineSrc Then
             strFindWord = vbCrLf
@@ -123,8 +123,7 @@ FIN:
             strAfter = txtAfter.Text
         End If
 
-        strTemp = fMain.txtMain.Text
-        fMain.txtMain.Text = Replace(strTemp, strFindWord, strAfter)
+        fMain.txtMain.Text = Replace(fMain.txtMain.Text, strFindWord, strAfter)
     End Sub
 
     Private Sub txtBefore_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBefore.TextChanged
