@@ -26,9 +26,9 @@ Public Class frmMain
         ' Mono raises Load again when ShowInTaskbar recreates the window; like Windows, this runs once.
         RemoveHandler MyBase.Load, AddressOf frmMain_Load
         'まず、あらかじめフォントを作成 
-        Dim fy As New Font("ＭＳ ゴシック", 9)
+        Dim fnt As New Font("ＭＳ ゴシック", 9)
         'でコントロールに設定 
-        txtMain.Font = fy
+        txtMain.Font = fnt
         Me.Opacity = 0.7
         FormRefresh()
 
@@ -449,15 +449,15 @@ Public Class frmMain
 
         pd.DocumentName = Path.GetFileName(strNowFile)
 
-        Dim icLists As New Icon(Me.GetType, "NetaPad16.ico")
+        Dim icNetaPad As New Icon(Me.GetType, "NetaPad16.ico")
         Dim ppd As PrintPreviewDialog = New PrintPreviewDialog()
-        ppd.Icon = icLists
+        ppd.Icon = icNetaPad
         ppd.WindowState = FormWindowState.Maximized
         ppd.SetBounds(0, 0, 600, 600)
         ppd.Document = pd
         ppd.ShowDialog()
         ppd.Dispose()
-        icLists.Dispose()
+        icNetaPad.Dispose()
         pd.Dispose()
     End Sub
 
@@ -478,10 +478,10 @@ Public Class frmMain
         pd.DocumentName = Path.GetFileName(strNowFile)
 
         'PrintDialogクラスの作成 
-        Dim ppd As PrintDialog = New PrintDialog()
-        ppd.Document = pd
+        Dim printdlg As PrintDialog = New PrintDialog()
+        printdlg.Document = pd
         '印刷の実行 
-        If ppd.ShowDialog() = DialogResult.OK Then
+        If printdlg.ShowDialog() = DialogResult.OK Then
             printPageCount = 0
             pd.Print()
         End If
@@ -843,9 +843,9 @@ Public Class frmMain
 
     Private Sub HTMLPreviewReLoad()
         'HTMLの再生
-        Dim fi As New StreamWriter(Application.StartupPath & "\html_preview.tmp", False, System.Text.Encoding.GetEncoding(932))
-        fi.WriteLine(txtMain.Text)
-        fi.Close()
+        Dim sw As New StreamWriter(Application.StartupPath & "\html_preview.tmp", False, System.Text.Encoding.GetEncoding(932))
+        sw.WriteLine(txtMain.Text)
+        sw.Close()
         fHTML.wbMain.Navigate(Application.StartupPath & "\html_preview.tmp")  'フォーム表示
     End Sub
 
@@ -856,9 +856,9 @@ Public Class frmMain
     Private Sub FontRecover()
         '元に戻す処理
         'まず、あらかじめフォントを作成 
-        Dim fy As New Font("ＭＳ ゴシック", 9)
+        Dim fnt As New Font("ＭＳ ゴシック", 9)
         'でコントロールに設定 
-        txtMain.Font = fy
+        txtMain.Font = fnt
     End Sub
 
     '保存終了

@@ -38,14 +38,14 @@ Public Class frmReplace
     Public Sub FindWord(ByVal strWord As String)
         Dim i As Integer
         Dim fText As TextBox
-        Dim str2 As String
+        Dim strDispWord As String
         Dim r, r2 As Integer
 
         Do While 1
             If strWord = vbCrLf Then
-                str2 = "改行"
+                strDispWord = "改行"
             Else
-                str2 = strWord
+                strDispWord = strWord
             End If
 
             fText = fMain.txtMain
@@ -53,7 +53,7 @@ Public Class frmReplace
             ' With an empty text box this branch is taken on every pass, so the prompts repeat
             ' until No.
             If (fText.SelectionStart + fText.SelectionLength) >= fText.TextLength Then
-                MessageBox.Show("下方向に """ & str2 & """ は見つかりませんでした", "検索", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("下方向に """ & strDispWord & """ は見つかりませんでした", "検索", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 r = MessageBox.Show("先頭から再検索を行いますか？", "検索", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 Select Case r
                     Case DialogResult.Yes
@@ -74,7 +74,7 @@ Public Class frmReplace
                     fText.SelectionLength = strWord.Length
                     Exit Do
                 Else
-                    MessageBox.Show("下方向に """ & str2 & """ は見つかりませんでした", "検索", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("下方向に """ & strDispWord & """ は見つかりませんでした", "検索", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     r2 = MessageBox.Show("先頭から再検索を行いますか？", "検索", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                     Select Case r2
                         Case DialogResult.Yes
